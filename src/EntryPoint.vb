@@ -51,6 +51,7 @@ Module EntryPoint
     Friend _TaskInformation As ConstantsAndStructures.TELTANORDataStructures.ServerTaskInfo
     Friend _MySocketProxy As TELTANORNetBase.TELTANORSocketProxy
     Friend _SecuritySettings As New Dictionary(Of String, String)
+    Friend _ProgramSettings() As TELTANORNetBase.QSSXDSProxy.SettingsEntryNET
     Friend WithEvents _SCB As New MySocketCallBack
     Friend WithEvents _XDSCB As New MyXDSCallBack
     Friend WithEvents _STCB As New MyServerTimerCallBack
@@ -202,6 +203,10 @@ Module EntryPoint
         TELTANORGlobal.ShowProgress(TELTANORGlobal.ApplicationFriendlyName, "Received Settings..", 87, True)
 
         TELTANORGlobal.ShowProgress(TELTANORGlobal.ApplicationFriendlyName, "Requesting UserSec from XDS..", 90, True)
+        GetUserSecurity()
+        _UsersecBCUPDT.LoadUserSec(TELTANORClass.ProcessRequestForUSERSEC("BCUPDT", 1, 70))
+        _UsersecAPDCTL.LoadUserSec(TELTANORClass.ProcessRequestForUSERSEC("APDCTL", 1, 70))
+        strTask = TELTANORClass.ProcessRequestForUSERSEC("TASK", 1, 70)
         Application.DoEvents()
         TELTANORGlobal.ShowProgress(TELTANORGlobal.ApplicationFriendlyName, "Received User Security. Setting up main form..", 93, True)
         Application.DoEvents()
@@ -333,6 +338,7 @@ Module EntryPoint
     End Sub
 
     Private Sub _XDSCB_DoneGettingSettings(ByVal sender As Object, ByVal settingsEntry() As TELTANORNetBase.QSSXDSProxy.SettingsEntryNET) Handles _XDSCB.DoneGettingSettings
+        _ProgramSettings = settingsEntry
         ' Setting this flag is what releases the settings wait in main.
         _SettingsReceived = True
         Application.DoEvents()
