@@ -299,7 +299,6 @@ Partial Class frmMain
         DataGridViewCellStyle2.Format = "MM/dd/yyyy"
         Me.qgBatchRecords.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.qgBatchRecords.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colDistrict, Me.colBatch, Me.colStatus, Me.colType, Me.colDesc, Me.colOpened, Me.colClosed, Me.colAudit, Me.colPmt, Me.colPaid, Me.colUserId, Me.colOverrideDD, Me.colDateControlled, Me.colCloseDate, Me.colLastDate, Me.colTime, Me.colStateChanged, Me.colServerMsg})
-        Me.qgBatchRecords.DataSource = Me._BatchBindingSource
         Me.qgBatchRecords.Dock = System.Windows.Forms.DockStyle.Fill
         Me.qgBatchRecords.Editable = True
         Me.qgBatchRecords.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystrokeOrF2

@@ -171,6 +171,7 @@ Public Class frmMain
     If _BatchData.RecordCount > 0 Then
       _BatchBindingSource.DataSource = _BatchData.SearchDataAsDataset
       _BatchBindingSource.DataMember = "Table1"
+      qgBatchRecords.DataSource = _BatchBindingSource
       qgBatchRecords.Visible = True
       tsBatch.Visible = True
       DisplayStatus(_BatchData.RecordCount & " batches found")

@@ -282,6 +282,68 @@ Namespace GUI.Controls
                 Return CurrentCell.ColumnIndex
             End Get
         End Property
+
+        ' Mono's check box cells neither use TrueValue/FalseValue (a "Y"/"N" column shows and saves
+        ' as if it held Booleans) nor raise CurrentCellDirtyStateChanged. On Mono the grid draws and
+        ' ticks those cells itself: a tick stores TrueValue or FalseValue in the cell at once and
+        ' raises CurrentCellDirtyStateChanged.
+        Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+        Private Function CheckColumn(col As Integer, row As Integer) As DataGridViewCheckBoxColumn
+            If Not OnMono OrElse col < 0 OrElse row < 0 Then Return Nothing
+            Return TryCast(Columns(col), DataGridViewCheckBoxColumn)
+        End Function
+
+        Private Shared Function IsTicked(column As DataGridViewCheckBoxColumn, value As Object) As Boolean
+            If column.TrueValue IsNot Nothing Then Return Equals(CStr(value), CStr(column.TrueValue))
+            If TypeOf value Is CheckState Then Return CType(value, CheckState) = CheckState.Checked
+            Return TypeOf value Is Boolean AndAlso CBool(value)
+        End Function
+
+        Private Sub Tick(column As DataGridViewCheckBoxColumn, cell As DataGridViewCell)
+            If cell.ReadOnly Then Return
+            Dim ticked As Boolean = Not IsTicked(column, cell.Value)
+            If ticked Then
+                cell.Value = If(column.TrueValue, CObj(True))
+            Else
+                cell.Value = If(column.FalseValue, CObj(False))
+            End If
+            OnCurrentCellDirtyStateChanged(EventArgs.Empty)
+            InvalidateCell(cell)
+        End Sub
+
+        Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+            Dim column As DataGridViewCheckBoxColumn = CheckColumn(e.ColumnIndex, e.RowIndex)
+            If column Is Nothing Then
+                MyBase.OnCellContentClick(e)
+            Else
+                Tick(column, Rows(e.RowIndex).Cells(e.ColumnIndex))
+            End If
+        End Sub
+
+        Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
+            If e.KeyData = Keys.Space AndAlso CurrentCell IsNot Nothing Then
+                Dim column As DataGridViewCheckBoxColumn = CheckColumn(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
+                If column IsNot Nothing Then
+                    Tick(column, CurrentCell)
+                    Return
+                End If
+            End If
+            MyBase.OnKeyUp(e)
+        End Sub
+
+        Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            Dim column As DataGridViewCheckBoxColumn = CheckColumn(e.ColumnIndex, e.RowIndex)
+            If e.Handled OrElse column Is Nothing Then Return
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.All And Not DataGridViewPaintParts.ContentForeground)
+            Dim box As Size = CheckBoxRenderer.GetGlyphSize(e.Graphics, VisualStyles.CheckBoxState.UncheckedNormal)
+            Dim at As New Point(e.CellBounds.X + (e.CellBounds.Width - box.Width) \ 2,
+                                e.CellBounds.Y + (e.CellBounds.Height - box.Height) \ 2)
+            CheckBoxRenderer.DrawCheckBox(e.Graphics, at, If(IsTicked(column, e.Value),
+                VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal))
+            e.Handled = True
+        End Sub
     End Class
 
 End Namespace
