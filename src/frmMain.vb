@@ -169,6 +169,7 @@ Public Class frmMain
     waitForm.Close()
 
     If _BatchData.RecordCount > 0 Then
+      qgBatchRecords.DataSource = Nothing
       _BatchBindingSource.DataSource = _BatchData.SearchDataAsDataset
       _BatchBindingSource.DataMember = "Table1"
       qgBatchRecords.DataSource = _BatchBindingSource

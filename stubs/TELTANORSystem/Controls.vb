@@ -99,7 +99,7 @@ Namespace GUI.Controls
     ''' A date picker that can show no date. ClearDate, or setting Value to ZERO_DATE, blanks it;
     ''' DateOnScreen is then ZERO_DATE. Any other date, set in code or chosen by the user, shows
     ''' again. Entering a blank picker shows today's date so it can be typed over or picked from
-    ''' the calendar; it counts as a date once the user changes it or closes the calendar, and
+    ''' the calendar; it counts as a date once the user changes it or opens the calendar, and
     ''' goes blank again on leaving if the user did neither.
     ''' </summary>
     Public Class TELTANORDateTimePicker2
@@ -179,23 +179,40 @@ Namespace GUI.Controls
             MyBase.OnValueChanged(e)
         End Sub
 
+        ''' <summary>Shows today's date in a blank picker; it stays "no date" until the user changes it.</summary>
+        Private Sub ShowToday()
+            _internal = True
+            Try
+                MyBase.Value = Date.Today
+            Finally
+                _internal = False
+            End Try
+            SetBlank(False)
+            Refresh()
+            ' Mono finds the part (day, month, year) a click is on from where it last drew each
+            ' part, so draw now, before the click that may be under way is handled.
+            Using g As Graphics = CreateGraphics()
+                OnPaint(New PaintEventArgs(g, ClientRectangle))
+            End Using
+        End Sub
+
         Protected Overrides Sub OnEnter(e As EventArgs)
-            If _cleared Then
-                _internal = True
-                Try
-                    MyBase.Value = Date.Today
-                Finally
-                    _internal = False
-                End Try
-                SetBlank(False)
-            End If
+            If _cleared AndAlso _blank Then ShowToday()
             MyBase.OnEnter(e)
         End Sub
 
-        Protected Overrides Sub OnCloseUp(e As EventArgs)
-            ' Closing the calendar takes the date it shows, even if it is the one already there.
-            If _cleared AndAlso Not _blank Then _cleared = False
-            MyBase.OnCloseUp(e)
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            ' Mono may move the focus only after handling the click.
+            If _cleared AndAlso _blank Then ShowToday()
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Private Sub PickerDropDown(sender As Object, e As EventArgs) Handles Me.DropDown
+            ' Opening the calendar takes the date it shows, even if the user then picks that same
+            ' date (which raises no ValueChanged) or closes it without picking. (Mono raises
+            ' DropDown without calling OnDropDown, so this is a handler.)
+            If _cleared AndAlso _blank Then ShowToday()
+            _cleared = False
         End Sub
 
         Protected Overrides Sub OnLeave(e As EventArgs)
@@ -285,8 +302,8 @@ Namespace GUI.Controls
 
         ' Mono's check box cells neither use TrueValue/FalseValue (a "Y"/"N" column shows and saves
         ' as if it held Booleans) nor raise CurrentCellDirtyStateChanged. On Mono the grid draws and
-        ' ticks those cells itself: a tick stores TrueValue or FalseValue in the cell at once and
-        ' raises CurrentCellDirtyStateChanged.
+        ' ticks those cells itself (a click, or Space, which Mono turns into a content click): a tick
+        ' stores TrueValue or FalseValue in the cell at once and raises CurrentCellDirtyStateChanged.
         Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
         Private Function CheckColumn(col As Integer, row As Integer) As DataGridViewCheckBoxColumn
@@ -295,7 +312,7 @@ Namespace GUI.Controls
         End Function
 
         Private Shared Function IsTicked(column As DataGridViewCheckBoxColumn, value As Object) As Boolean
-            If column.TrueValue IsNot Nothing Then Return Equals(CStr(value), CStr(column.TrueValue))
+            If column.TrueValue IsNot Nothing Then Return Convert.ToString(value) = Convert.ToString(column.TrueValue)
             If TypeOf value Is CheckState Then Return CType(value, CheckState) = CheckState.Checked
             Return TypeOf value Is Boolean AndAlso CBool(value)
         End Function
@@ -321,15 +338,10 @@ Namespace GUI.Controls
             End If
         End Sub
 
-        Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
-            If e.KeyData = Keys.Space AndAlso CurrentCell IsNot Nothing Then
-                Dim column As DataGridViewCheckBoxColumn = CheckColumn(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
-                If column IsNot Nothing Then
-                    Tick(column, CurrentCell)
-                    Return
-                End If
-            End If
-            MyBase.OnKeyUp(e)
+        Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+            ' Mono would write the check box's Boolean over the cell's value when the edit ends.
+            MyBase.OnCellBeginEdit(e)
+            If CheckColumn(e.ColumnIndex, e.RowIndex) IsNot Nothing Then e.Cancel = True
         End Sub
 
         Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)

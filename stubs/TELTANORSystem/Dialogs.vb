@@ -56,7 +56,15 @@ Namespace TELTANORNetBase
             Dim name As String = If(String.IsNullOrEmpty(form.Name), "Form", form.Name)
             Dim file As String = Path.Combine(folder, name & "-" & Now.ToString("yyyyMMdd-HHmmss") & ".png")
             Using bmp As New Bitmap(form.Width, form.Height)
-                form.DrawToBitmap(bmp, New Rectangle(0, 0, form.Width, form.Height))
+                If Type.GetType("Mono.Runtime") Is Nothing Then
+                    form.DrawToBitmap(bmp, New Rectangle(0, 0, form.Width, form.Height))
+                Else
+                    ' Mono's DrawToBitmap leaves the picture blank: copy the form from the screen.
+                    form.Refresh()
+                    Using g As Graphics = Graphics.FromImage(bmp)
+                        g.CopyFromScreen(form.Location, Point.Empty, form.Size)
+                    End Using
+                End If
                 bmp.Save(file, Imaging.ImageFormat.Png)
             End Using
             _lastPrintFile = file

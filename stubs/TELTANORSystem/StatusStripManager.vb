@@ -106,13 +106,15 @@ Namespace TELTANORNetBase
             ' second, takes the bottom edge and the upper one sits just above it.
             form.SuspendLayout()
             If Not hasUpper Then
-                Dim upper As New StatusStrip With {.Name = UpperStripName, .Dock = DockStyle.Bottom, .SizingGrip = False}
+                Dim upper As New StatusStrip With {.Name = UpperStripName, .Dock = DockStyle.Bottom, .SizingGrip = False,
+                                                .MinimumSize = New Size(0, 22)}
                 upper.Items.Add(New ToolStripStatusLabel With {
                     .Name = MessageLabelName, .Spring = True, .TextAlign = ContentAlignment.MiddleLeft})
                 form.Controls.Add(upper)
             End If
             If Not hasLower Then
-                Dim lower As New StatusStrip With {.Name = LowerStripName, .Dock = DockStyle.Bottom}
+                Dim lower As New StatusStrip With {.Name = LowerStripName, .Dock = DockStyle.Bottom,
+                                                .MinimumSize = New Size(0, 22)}
                 lower.Items.Add(New ToolStripStatusLabel With {
                     .Name = UsersecLabelName, .Spring = True, .TextAlign = ContentAlignment.MiddleLeft})
                 lower.Items.Add(New ToolStripStatusLabel With {
