@@ -178,6 +178,7 @@ Partial Class frmMain
         '
         'tsBatch
         Me.tsBatch.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbAdd, Me.tsbAdd9000, Me.tsbChangeXBatch, Me.tssBatch1, Me.tsbClose, Me.tsbReopen, Me.tsbAudit, Me.tsbRelease, Me.tsbRehold, Me.tsbVoid, Me.tsbUnvoid, Me.tssBatch2, Me.tsbSaveChanges, Me.tsbEnviron, Me.tsddAttachments})
+        Me.tsBatch.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tsBatch.Location = New System.Drawing.Point(0, 60)
         Me.tsBatch.Name = "tsBatch"
         Me.tsBatch.Size = New System.Drawing.Size(1000, 25)

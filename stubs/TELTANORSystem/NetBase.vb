@@ -166,9 +166,13 @@ Namespace TELTANORNetBase
             ProgressWindow.CloseProgress()
         End Sub
 
-        ''' <summary>The vendor's icons are not here: every key gives the same blank 16x16 icon.</summary>
+        ''' <summary>The vendor's icons are not here: every key gives the same blank placeholder, a framed white square.</summary>
         Public Shared Function GetTELTANORIcon(ByVal key As String) As Icon
             Using bmp As New Bitmap(16, 16)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.FillRectangle(Brushes.White, 1, 1, 14, 14)
+                    g.DrawRectangle(Pens.Gray, 1, 1, 13, 13)
+                End Using
                 Return Icon.FromHandle(bmp.GetHicon())
             End Using
         End Function
