@@ -10,7 +10,7 @@ Public Class StartTests
          ' districts of the user's year, the user's own selected and the list open to a TASK 2 user
          Assert.Equal(New String() {"80-NORTH VALLEY USD", "81-SOUTH BAY USD", "82-EAST HILLS SD", "83-WEST MESA SD"},
                       EntryPoint._mainForm.cboDistricts.Items.Cast(Of String).ToArray)
-         Assert.Equal("80-NORTH VALLEY USD", EntryPoint._mainForm.cboDistricts.Text)
+         Assert.Equal("80-NORTH VALLEY USD", ShownDistrict)
          Assert.True(EntryPoint._mainForm.cboDistricts.Enabled)
          ' user security and settings
          Assert.Equal("Y", _UsersecBCUPDT.super_user)

@@ -11,12 +11,17 @@ Imports System.Threading
 Friend Module TestProgram
   Private _uiThread As Thread
   Private ReadOnly _shown As New ManualResetEvent(False)
+  ''' <summary>The search panel's district when the main window first showed (later tests change it).</summary>
+  Friend ShownDistrict As String
 
   Friend Sub Start()
     SyncLock _shown
       If _uiThread Is Nothing Then
         _uiThread = New Thread(Sub()
-                                 AddHandler EntryPoint._mainForm.Shown, Sub() _shown.Set()
+                                 AddHandler EntryPoint._mainForm.Shown, Sub()
+                                                                           ShownDistrict = EntryPoint._mainForm.cboDistricts.Text
+                                                                           _shown.Set()
+                                                                         End Sub
                                  EntryPoint.main(New String() {"PORT=7001", "SID=1001"})
                                End Sub)
         _uiThread.SetApartmentState(ApartmentState.STA)

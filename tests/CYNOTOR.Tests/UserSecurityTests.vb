@@ -36,7 +36,8 @@ Public Class UserSecurityTests
   ''' <summary>CHGDIS0 and CHGDIS1, 50 characters each, with the user's district (80, from 0) on.</summary>
   <Fact>
   Public Sub ChgdisIsBothHalvesWithTheUsersDistrictOn()
-    Ui(Sub() Assert.Equal(New String("N"c, 80) & "YYYY" & New String("N"c, 16), EntryPoint._SecuritySettings("CHGDIS")))
+    ' JSMITH's CHGDIS1 is 34 characters with 81-83 on; the code pads it to 50 and turns on 80, the user's district.
+    Ui(Sub() Assert.Equal(New String("N"c, 80) & "YYYY" & New String(" "c, 16), EntryPoint._SecuritySettings("CHGDIS")))
   End Sub
 
 End Class
