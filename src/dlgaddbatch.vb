@@ -70,7 +70,7 @@ Public Class dlgAddBatch
         End If
         If booMissingDesc = True Then errorMsg.AppendLine("Batch description required.")
         If booNoDueDates = True Then errorMsg.AppendLine("If controlling the Batch by Due Date, at least one date must be entered")
-        _SSManager.setStatusMessage(errorMsg.ToString().Replace(vbCrLf, "  ").Trim())
+        _SSManager.setStatusMessage(errorMsg.ToString().Replace(Environment.NewLine, "  ").Trim())
         MsgBox(errorMsg.ToString(), vbInformation, "Validation Error")
         SemaphoreFlag = False
         ' Focus goes to the first failing field. The batch number wins over the description.
