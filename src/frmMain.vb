@@ -127,7 +127,7 @@ Public Class frmMain
   End Sub
 
   ''' <summary>Lists the DISTRICT1 master file in cbo and selects the district strDistrict.</summary>
-  Private Sub FillDistricts(ByVal cbo As ComboBox, ByVal strDistrict As String)
+  Friend Sub FillDistricts(ByVal cbo As ComboBox, ByVal strDistrict As String)
     cbo.Items.Clear()
     For Each strItem As String In QSSXDSProxy.MasterFileDictionary("DISTRICT1").Keys
       cbo.Items.Add(strItem)

@@ -6,10 +6,7 @@ Public Class AddBatchTests
                 Dim dlg As New dlgAddBatch
                 dlg.minBatch = lngMin
                 dlg.maxBatch = lngMax
-                For Each strItem As String In QSSXDSProxy.MasterFileDictionary("DISTRICT1").Keys
-                  dlg.cboDistricts.Items.Add(strItem)
-                Next
-                dlg.cboDistricts.SelectedIndex = dlg.cboDistricts.FindString(strDistrict)
+                EntryPoint._mainForm.FillDistricts(dlg.cboDistricts, strDistrict)
                 dlg.Show(EntryPoint._mainForm)
                 Application.DoEvents()
                 Return dlg

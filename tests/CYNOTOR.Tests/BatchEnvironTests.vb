@@ -5,10 +5,7 @@ Public Class BatchEnvironTests
     Return Ui(Function()
                 Dim dlg As New dlgSetBatchEnviron
                 booFirstTimeLoad = True
-                For Each strItem As String In QSSXDSProxy.MasterFileDictionary("DISTRICT1").Keys
-                  dlg.cboDistricts.Items.Add(strItem)
-                Next
-                dlg.cboDistricts.SelectedIndex = dlg.cboDistricts.FindString(Left(EntryPoint._mainForm.cboDistricts.Text, 2))
+                EntryPoint._mainForm.FillDistricts(dlg.cboDistricts, EntryPoint._mainForm.cboDistricts.Text)
                 dlg.Show(EntryPoint._mainForm)
                 Application.DoEvents()
                 dlg.cboDistricts.SelectedIndex = dlg.cboDistricts.FindString(strDistrict)
