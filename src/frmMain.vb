@@ -126,11 +126,12 @@ Public Class frmMain
     AttachmentsManager.Disconnect()
   End Sub
 
-  ''' <summary>Lists the DISTRICT1 master file in cbo and selects the district strDistrict.</summary>
+  ''' <summary>Lists the DISTRICT1 districts the user may change to in cbo and selects the district strDistrict.</summary>
   Friend Sub FillDistricts(ByVal cbo As ComboBox, ByVal strDistrict As String)
     cbo.Items.Clear()
+    ' Only the districts the user may change to: CHGDIS holds "Y" at the district number's index.
     For Each strItem As String In QSSXDSProxy.MasterFileDictionary("DISTRICT1").Keys
-      cbo.Items.Add(strItem)
+      If EntryPoint._SecuritySettings(EntryPoint.CHGDIS).Chars(CInt(Microsoft.VisualBasic.Left(strItem, 2))) = "Y"c Then cbo.Items.Add(strItem)
     Next
     cbo.SelectedIndex = cbo.FindString(Microsoft.VisualBasic.Left(strDistrict, 2))
   End Sub
@@ -218,10 +219,13 @@ Public Class frmMain
   End Sub
 
   Private Sub tsbStatus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbClose.Click, tsbReopen.Click, tsbAudit.Click, tsbRelease.Click, tsbRehold.Click, tsbVoid.Click, tsbUnvoid.Click
-    ' Re-hold and unvoid both hold the batch for audit again.
+    ' Release for Audit, Re-hold and Unvoid all send H, which the server reads by the batch's status,
+    ' so each of them sends only the rows of its own from-status (Open or Closed, Rel for Payment, Void).
     Dim strAction As String = New Dictionary(Of Object, String) From {{tsbClose, "C"}, {tsbReopen, "O"}, {tsbAudit, "H"}, {tsbRelease, "R"}, {tsbRehold, "H"}, {tsbVoid, "V"}, {tsbUnvoid, "H"}}(sender)
+    Dim strFrom As String = If(sender Is tsbAudit, "OC", If(sender Is tsbRehold, "R", If(sender Is tsbUnvoid, "V", "")))
     Dim sbRecords As New System.Text.StringBuilder
     For Each gridRow As DataGridViewRow In qgBatchRecords.SelectedRows
+      If strFrom <> "" AndAlso Not Array.Exists(strFrom.ToCharArray, Function(c) GetStatusTextFromCode(c) = gridRow.Cells("colStatus").Value.ToString) Then Continue For
       sbRecords.Append(strAction & " " & gridRow.Cells("colDistrict").Value & _BatchData.SearchParms.Year & gridRow.Cells("colBatch").Value)
     Next
     If sbRecords.Length = 0 Then

@@ -171,6 +171,7 @@ Namespace GUI.Controls
                 Format = _savedFormat
             End If
             _blank = blank
+            Invalidate() ' Mono does not repaint for a new format
         End Sub
 
         Protected Overrides Sub OnValueChanged(e As EventArgs)

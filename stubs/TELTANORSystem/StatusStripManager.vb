@@ -123,6 +123,12 @@ Namespace TELTANORNetBase
                 form.Controls.Add(lower)
             End If
             form.ResumeLayout()
+            ' Mono does not lay out strips added to an AutoSize form; one layout with AutoSize off does.
+            If form.AutoSize Then
+                form.AutoSize = False
+                form.PerformLayout()
+                form.AutoSize = True
+            End If
         End Sub
 
     End Class

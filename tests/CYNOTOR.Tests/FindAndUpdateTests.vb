@@ -68,7 +68,7 @@ Public Class FindAndUpdateTests
   End Sub
 
   <Fact>
-  Public Sub ClosingAnOpenBatchShowsTheServersResultInItsRow()
+  Public Sub ClosingAnOpenBatchShowsTheServersResultInItsRowThenReleaseForAuditTakesOnlyOpenOrClosedRows()
     Ui(Sub()
          Dim dt As DataTable = Find("80", "1", "1")
          With EntryPoint._mainForm
@@ -82,6 +82,19 @@ Public Class FindAndUpdateTests
            Assert.Equal("Closed an open batch - Updated successfully completed", .Item("colServerMsg"))
            Assert.Equal(Today, .Item("colClosed"))
          End With
+         ' Release for Audit sends H, which unvoids a Void batch: the Void row 0006 is left out.
+         dt = Find("80", "1", "6")
+         With EntryPoint._mainForm
+           .qgBatchRecords.ClearSelection()
+           .qgBatchRecords.Rows(5).Selected = True
+           .tsbAudit.PerformClick()
+           Assert.Equal("Select the batches first", TELTANORStatusStripManager.GetStatusMessage(EntryPoint._mainForm))
+           .qgBatchRecords.Rows(0).Selected = True
+           .tsbAudit.PerformClick()
+         End With
+         Assert.Equal("Rel/Held for Audit", dt.Rows(0)("colStatus"))
+         Assert.Equal("Void", dt.Rows(5)("colStatus"))
+         Assert.Equal("", dt.Rows(5)("colServerMsg").ToString)
        End Sub)
   End Sub
 

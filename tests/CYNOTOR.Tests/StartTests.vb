@@ -20,4 +20,19 @@ Public Class StartTests
        End Sub)
   End Sub
 
+  <Fact>
+  Public Sub DistrictListsHoldOnlyTheDistrictsTheUsersChgdisAllows()
+    Ui(Sub()
+         Dim chgdis As String = EntryPoint._SecuritySettings("CHGDIS")
+         Try
+           EntryPoint._SecuritySettings("CHGDIS") = chgdis.Remove(82, 1).Insert(82, "N")
+           Dim cbo As New ComboBox
+           EntryPoint._mainForm.FillDistricts(cbo, "83")
+           Assert.Equal(New String() {"80-NORTH VALLEY USD", "81-SOUTH BAY USD", "83-WEST MESA SD"}, cbo.Items.Cast(Of String).ToArray)
+         Finally
+           EntryPoint._SecuritySettings("CHGDIS") = chgdis
+         End Try
+       End Sub)
+  End Sub
+
 End Class
