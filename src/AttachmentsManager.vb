@@ -70,8 +70,8 @@ Public Class AttachmentsManager
                 Connecting = True
                 appToken = serviceWrapper.Connect(AppName)
                 ' Pumps the message loop so the ChannelOpened handler can run and clear
-                ' Connecting. The call blocks here until that event has fired.
-                While Connecting
+                ' Connecting. The call blocks here until that event has fired or Connect failed.
+                While Connecting And Err.Number = 0
                     Application.DoEvents()
                 End While
             End If
@@ -93,7 +93,7 @@ Public Class AttachmentsManager
             If Not Connected Then
                 Connecting = True
                 appToken = serviceWrapper.Connect(AppName)
-                While Connecting
+                While Connecting And Err.Number = 0
                     Application.DoEvents()
                 End While
             End If
@@ -115,7 +115,7 @@ Public Class AttachmentsManager
             If Not Connected Then
                 Connecting = True
                 appToken = serviceWrapper.Connect(AppName)
-                While Connecting
+                While Connecting And Err.Number = 0
                     Application.DoEvents()
                 End While
 
@@ -135,7 +135,7 @@ Public Class AttachmentsManager
             If Not Connected Then
                 Connecting = True
                 appToken = serviceWrapper.Connect(AppName)
-                While Connecting
+                While Connecting And Err.Number = 0
                     Application.DoEvents()
                 End While
             End If

@@ -215,8 +215,7 @@ Module EntryPoint
 
         Application.DoEvents()
         TELTANORGlobal.ShowProgress(TELTANORGlobal.ApplicationFriendlyName, "Waiting for Masterfiles..", 97, True)
-        ' Only _XDSCB_DoneGettingMF sets this flag. If that handler fails before setting it,
-        ' startup stays in this loop.
+        ' Only _XDSCB_DoneGettingMF sets this flag, whether or not it stored the file.
         While Not _MasterfilesReceived
             Application.DoEvents()
         End While
@@ -278,11 +277,9 @@ Module EntryPoint
         ' An empty A, or one that yields no pieces, returns Nothing.
         For i = 0 To UBound(A)                               ' Loop by the original record
             iii = 1                                        ' Start with the first character
-            ' The division is floating point and CInt rounds halves to even. A length of 10
-            ' with L = 4 gives 2.5, which rounds to 2 pieces, and the last 2 characters are
-            ' dropped. A length of 14 gives 3.5, which rounds to 4 pieces, and the last piece
-            ' holds only 2 characters. A length of 2 gives 0.5, which rounds to 0 pieces.
-            For j As Integer = 0 To CInt(A(i).Length / L) - 1 ' Loop for the number of sub-lengths in the original record
+            ' The piece count is rounded up, so a length of 10 with L = 4 gives 3 pieces and the
+            ' last one holds the remaining 2 characters.
+            For j As Integer = 0 To CInt(Math.Ceiling(A(i).Length / L)) - 1 ' Loop for the number of sub-lengths in the original record
                 ' ii is never reset, so numbering continues across records.
                 ii = ii + 1                                ' Counter for sub-records
                 ReDim Preserve B(ii - 1)                   ' Resize the sub-record array
@@ -324,8 +321,7 @@ Module EntryPoint
             QSSXDSProxy.SetupMF("GLDSYS.DISTRICT", "DISTRICT1", DD)
             ' The district data is stored under "DISTRICT1", the same name passed to SetupMF.
             QSSXDSProxy.AddToMasterFileDictionary("DISTRICT1", QSSXDSProxy.ReturnMFAsObjectDictionary(DD, New TELTANORSystem.Databases.GLDSYS.DISTRICT(Nothing), _MySocketProxy.ServerDataType))
-            ' The flag is set only after the file is stored, so main cannot continue to the
-            ' form with it missing.
+            ' On success the flag is set only after the file is stored.
             _MasterfilesReceived = True
             Application.DoEvents()
             ' At 99%, this is the last progress step before Application.Run.
@@ -333,6 +329,8 @@ Module EntryPoint
 
         Catch ex As Exception
             Dim y As Exception = ex
+            ' Releases the wait in main, which would otherwise spin for good.
+            _MasterfilesReceived = True
         End Try
 
     End Sub

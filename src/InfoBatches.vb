@@ -127,9 +127,11 @@ Public Class InfoBatches
       Dim returnValue As Integer
 
       If (Me.District = other.District And Me.Year = other.Year) Then
-        returnValue = -1
-      Else
         returnValue = 0
+      ElseIf Me.District = other.District Then
+        returnValue = String.CompareOrdinal(Me.Year, other.Year)
+      Else
+        returnValue = String.CompareOrdinal(Me.District, other.District)
       End If
 
       Return returnValue
@@ -301,6 +303,7 @@ Public Class InfoBatches
       RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchUpdateDone
       RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchAddDone
       RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf ProcessBatchEnvironment
+      RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchEnvironmentUpdateDone
     Catch ex As Exception
     End Try
 
@@ -309,8 +312,9 @@ Public Class InfoBatches
     Catch ex As Exception
     End Try
 
-    ' Clearing these flags ends the wait loops in Search.
+    ' Clearing these flags ends the wait loops in Search, Update, Add and UpdateBatchEnvironment.
     _IsSearching = False
+    _IsUpdating = False
     _IsProcessing = False
     EntryPoint._mainForm.DisplayStatus("Server timed out")
   End Sub 'HandleTimeout
@@ -360,6 +364,7 @@ Public Class InfoBatches
       RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf ProcessBatchSearch
       AddHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf ProcessBatchSearch
     End If
+    RemoveHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
     AddHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
 
     _IsSearching = True
@@ -405,6 +410,7 @@ Public Class InfoBatches
     intMaxCmdSize = intMult * intRecSize
 
     AddHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchUpdateDone
+    RemoveHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
     AddHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
 
     ' This is cleared so the first reply starts a new array instead of appending to results from
@@ -467,6 +473,7 @@ Public Class InfoBatches
 
     'add an event handler for batch add
     AddHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchAddDone
+    RemoveHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
     AddHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
 
     _IsUpdating = True
@@ -490,6 +497,7 @@ Public Class InfoBatches
 
     'add an event handler for batch environment update
     AddHandler EntryPoint._SCB.NotifyReceiveComplete, AddressOf BatchEnvironmentUpdateDone
+    RemoveHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
     AddHandler EntryPoint._SCB.NotifyServerTimeout, AddressOf HandleTimeout
 
     _IsUpdating = True
@@ -1041,20 +1049,20 @@ Public Class InfoBatches
 
     'set the number of records in the data member
     _RecordCount = UBound(strBatchInfo) + 1
-    ' _SearchData holds one entry per split record, and _RecordCount is that number. An exception
-    ' in this loop stops the parsing of the remaining records.
-    Try
-      For i As Integer = LBound(strBatchInfo) To UBound(strBatchInfo)
+    ' _SearchData holds one entry per split record, and _RecordCount is that number. A record
+    ' that fails to parse keeps its empty batch, and the remaining records are still parsed.
+    For i As Integer = LBound(strBatchInfo) To UBound(strBatchInfo)
+      Try
         'Add a new record in the array
         _SearchData(i) = New BatchSearchData("dummy")
         EntryPoint._mainForm.DisplayStatus("Processing " & i + 1 & " of " & UBound(strBatchInfo) + 1 & " records")
         'parse each record into an array
         _SearchData(i).APBatch = _SearchData(i).APBatch.FromString(strBatchInfo(i).ToString, EntryPoint._MySocketProxy.ServerDataType)
         System.Windows.Forms.Application.DoEvents()
-      Next
-    Catch ex As Exception
+      Catch ex As Exception
 
-    End Try
+      End Try
+    Next
 
     'clean up and add items to data set
     EntryPoint._mainForm.DisplayStatus("Updating grid")

@@ -217,11 +217,11 @@ Public Class dlgChangeXBatch
 
     ''' <summary>
     ''' KeyPreview is set on the form, so these keys work whichever child control has focus. F1
-    ''' without Ctrl does nothing.
+    ''' without Ctrl does nothing, and F2 saves only while Return is enabled.
     ''' </summary>
     Private Sub dlgChangeXBatch_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
 
-        If e.KeyCode = Windows.Forms.Keys.F2 Then
+        If e.KeyCode = Windows.Forms.Keys.F2 AndAlso tsbReturn.Enabled Then
             'command button 1
             cmdCentral("tsbReturn")
 
@@ -234,7 +234,8 @@ Public Class dlgChangeXBatch
         End If
 
     End Sub
-    Private Sub tsbReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbReturn.Click
+    ' Not wired to tsbReturn.Click: ToolStrip1_ItemClicked already saves on that click.
+    Private Sub tsbReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         cmdCentral("tsbReturn")
     End Sub
     Private Sub ChangeXBatch(ByVal StateMode As State_Change, Optional ByVal BatchNo As String = "")

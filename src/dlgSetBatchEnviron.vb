@@ -49,8 +49,9 @@ Public Class dlgSetBatchEnviron
                     Exit Sub
                 Else
                     _SSManager.DataAccessModePanel.Visible = False
-                    ' Rows whose colBatchChanged is "Original" lose their cell marks here. Success
-                    ' and Failed rows keep them and go out again on the next save.
+                    ' Rows whose colBatchChanged is "Original" or "Success" lose their cell marks
+                    ' here, so a later edit counts again. Failed rows keep them and go out again
+                    ' on the next save.
                     ResetGridRowColors()
                     qgDistrictRecords.GoToRow(1)
                     recsChanged = 0
@@ -111,10 +112,11 @@ Public Class dlgSetBatchEnviron
 
                     System.Windows.Forms.Application.DoEvents()
 
-                    ' Disabling Return also clears the unsaved-changes test in
-                    ' cboDistricts_SelectedValueChanged.
-                    tsbReturn.Enabled = False
-                    tsbSave.Enabled = False
+                    ' A successful update disables Return, which also clears the unsaved-changes
+                    ' test in cboDistricts_SelectedValueChanged. A failed one (4) leaves both
+                    ' buttons on, so the edits can be saved again.
+                    tsbReturn.Enabled = (lngReturnStat = 4)
+                    tsbSave.Enabled = (lngReturnStat = 4)
 
                     If strMode = "Stay" Then
                         If lngReturnStat = 4 Then
@@ -390,6 +392,8 @@ Public Class dlgSetBatchEnviron
 
                         If qgDistrictRecords.Rows(gridRow.Index).Cells("colBatchChanged").Value = "Success" Then
                             gridRow.DefaultCellStyle.BackColor = Color.LightBlue
+                            qgDistrictRecords.Rows(gridRow.Index).Cells("colEnableBatch").Style.BackColor = Color.LightBlue
+                            qgDistrictRecords.Rows(gridRow.Index).Cells("colAllowRev").Style.BackColor = Color.LightBlue
 
                         ElseIf qgDistrictRecords.Rows(gridRow.Index).Cells("colBatchChanged").Value = "Failed" Then
                             gridRow.DefaultCellStyle.BackColor = Color.Red
@@ -409,6 +413,8 @@ Public Class dlgSetBatchEnviron
 
                         If qgDistrictRecords.Rows(gridRow.Index).Cells("colBatchChanged").Value = "Success" Then
                             gridRow.DefaultCellStyle.BackColor = Color.LightBlue
+                            qgDistrictRecords.Rows(gridRow.Index).Cells("colEnableBatch").Style.BackColor = Color.LightBlue
+                            qgDistrictRecords.Rows(gridRow.Index).Cells("colAllowRev").Style.BackColor = Color.LightBlue
 
                         ElseIf qgDistrictRecords.Rows(gridRow.Index).Cells("colBatchChanged").Value = "Failed" Then
 
@@ -435,6 +441,8 @@ Public Class dlgSetBatchEnviron
     End Sub
 
     Private Sub qcbAllDistricts_CheckedChanged(sender As Object, e As EventArgs) Handles qcbAllDistricts.CheckedChanged
+        ' Pending edits get the save prompt that a change of district gives.
+        If tsbReturn.Enabled AndAlso MsgBox("Do you want to save changes?", MsgBoxStyle.YesNo, "Save Changes?") = MsgBoxResult.Yes Then Call cmdSave("Stay")
         If qcbAllDistricts.Checked Then
             cboDistricts.Enabled = False
             Call InvokeDistrictSearch("All")

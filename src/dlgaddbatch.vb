@@ -37,7 +37,8 @@ Public Class dlgAddBatch
 
     If (strCommandName = "tsbReturn" Or strCommandName = "tsbSave") Then
       If Not CoreRoutines.BlankStringValue(qtbBatch.Text) Then
-        If CLng(qtbBatch.Text) < minBatch Or CLng(qtbBatch.Text) > maxBatch Then
+        ' Text that is not a number, such as pasted "12a", counts as out of range.
+        If Not IsNumeric(qtbBatch.Text) OrElse (CLng(qtbBatch.Text) < minBatch Or CLng(qtbBatch.Text) > maxBatch) Then
           booOutOfRange = True
         Else
           ' Only in-range numbers are padded, e.g. "7" becomes "0007".

@@ -30,6 +30,9 @@ Public Class frmWait
       Me.ClientRectangle,
       stringFormat)
     e.Graphics.FillPath(brush, graphicsPath)
+    graphicsPath.Dispose()
+    stringFormat.Dispose()
+    brush.Dispose()
 
   End Sub
 

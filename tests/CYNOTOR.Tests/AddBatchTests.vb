@@ -66,6 +66,7 @@ Public Class AddBatchTests
   <Theory>
   <InlineData("", "Office chairs", "Batch number required.")>
   <InlineData("9500", "Office chairs", "Batch must be between 0001 and 8999.")>
+  <InlineData("12a", "Office chairs", "Batch must be between 0001 and 8999.")>
   <InlineData("14", "", "Batch description required.")>
   Public Sub SaveShowsTheValidationMessageAndAddsNothing(ByVal batch As String, ByVal desc As String, ByVal expected As String)
     Dim dlg As dlgAddBatch = OpenAddBatch(1, 8999, "80")

@@ -87,6 +87,25 @@ Public Class BatchEnvironTests
        End Sub)
   End Sub
 
+  <Fact>
+  Public Sub AllDistrictsWithAPendingEditAsksToSaveIt()
+    Dim dlg As dlgSetBatchEnviron = OpenEnviron("82")
+    Try
+      Dim allowRev As String = Ui(Function()
+                                    Dim value As String = IIf(dlg.qgDistrictRecords.Rows(0).Cells("colAllowRev").Value = "Y", "N", "Y")
+                                    Tick(dlg, "colAllowRev", value)
+                                    Return value
+                                  End Function)
+      Assert.Equal("Do you want to save changes?", AnswerMessageBox(Sub() dlg.qcbAllDistricts.Checked = True, "Yes"))
+      Ui(Sub()
+           Dim row As DataGridViewRow = dlg.qgDistrictRecords.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colDistrict").Value = "82")
+           Assert.Equal(allowRev, row.Cells("colAllowRev").Value)
+         End Sub)
+    Finally
+      Ui(Sub() dlg.Close())
+    End Try
+  End Sub
+
   <Theory>
   <InlineData("S", "Y", "N")>
   <InlineData("R", "Y", "Y")>

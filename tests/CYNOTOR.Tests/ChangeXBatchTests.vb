@@ -61,13 +61,20 @@ Public Class ChangeXBatchTests
   <Theory>
   <InlineData("7777", "BATCH NOT FOUND", "")>
   <InlineData("0003", "Open", "S")>
-  Public Sub ABatchThatIsNotAnXBatchOpensWithReturnDisabled(ByVal batchNo As String, ByVal statusText As String, ByVal kind As String)
+  Public Sub ABatchThatIsNotAnXBatchOpensWithReturnDisabledAndF2SavesNothing(ByVal batchNo As String, ByVal statusText As String, ByVal kind As String)
     OnServer("SQL", Sub()
                       Using dlg As New dlgChangeXBatch("81", batchNo, "26")
                         Assert.Equal(statusText, dlg.qlXStatus.Text)
                         Assert.Equal(kind, dlg.qlXType.Text)
                         Assert.False(dlg.tsbReturn.Enabled)
                         Assert.False(dlg.grpXDueDate.Enabled)
+                        ' and F2 sends nothing
+                        Dim replies As Integer = 0
+                        Dim count As MySocketCallBack.NotifyReceiveCompleteEventHandler = Sub() replies += 1
+                        AddHandler EntryPoint._SCB.NotifyReceiveComplete, count
+                        CallPrivate(dlg, "dlgChangeXBatch_KeyUp", dlg, New KeyEventArgs(Keys.F2))
+                        RemoveHandler EntryPoint._SCB.NotifyReceiveComplete, count
+                        Assert.Equal(0, replies)
                       End Using
                     End Sub)
   End Sub

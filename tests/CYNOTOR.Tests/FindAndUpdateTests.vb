@@ -202,19 +202,23 @@ Public Class FindAndUpdateTests
                          End Sub)
   End Sub
 
-  ''' <summary>Pieces of 4; the count is CInt of length / 4, which rounds halves to even.</summary>
+  ''' <summary>Pieces of 4, numbered on across records; a short rest is a last piece of its own.</summary>
   <Theory>
   <InlineData("ABCDEFGH|IJKL", "ABCD EFGH IJKL")>
-  <InlineData("ABCDEFGHIJ", "ABCD EFGH")>
-  <InlineData("ABCDEFGHIJKLMN", "ABCD EFGH IJKL MN")>
-  <InlineData("AB", Nothing)>
-  Public Sub SplitRecordsCutsAsManyPiecesAsCIntRounds(ByVal records As String, ByVal pieces As String)
-    Dim result As String() = EntryPoint.SplitRecords(records.Split("|"c), 4)
-    If pieces Is Nothing Then
-      Assert.Null(result)
-    Else
-      Assert.Equal(pieces.Split(" "c), result)
-    End If
+  <InlineData("ABCDEFGHIJ", "ABCD EFGH IJ")>
+  Public Sub SplitRecordsCutsPiecesOfTheRecordSize(ByVal records As String, ByVal pieces As String)
+    Assert.Equal(pieces.Split(" "c), EntryPoint.SplitRecords(records.Split("|"c), 4))
+  End Sub
+
+  ''' <summary>Search parameters order by district, then year, and are equal only when both are.</summary>
+  <Fact>
+  Public Sub SearchParmsCompareByDistrictThenYear()
+    Dim parms As New BatchSearchParms With {.District = "81", .Year = "26"}
+    Assert.Equal(New Integer() {0, 1, -1, 1},
+                 New Integer() {parms.CompareTo(New BatchSearchParms With {.District = "81", .Year = "26"}),
+                                Math.Sign(parms.CompareTo(New BatchSearchParms With {.District = "80", .Year = "27"})),
+                                Math.Sign(parms.CompareTo(New BatchSearchParms With {.District = "82", .Year = "25"})),
+                                Math.Sign(parms.CompareTo(New BatchSearchParms With {.District = "81", .Year = "25"}))})
   End Sub
 
   <Theory>
