@@ -92,7 +92,6 @@ Module EntryPoint
                 End
             End If
         Catch exc As Exception
-            Dim y As Exception = exc
         End Try
     End Sub
 
@@ -129,7 +128,6 @@ Module EntryPoint
                 End
             End If
         Catch exc As Exception
-            Dim y As Exception = exc
         End Try
     End Sub
 
@@ -229,27 +227,26 @@ Module EntryPoint
     Friend Sub GetUserSecurity()
 
         Dim strTemp As String = Nothing
-        Dim CHGDISBytes(99) As Char
 
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(CHGDIS0, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(CHGDIS0, 1, 70)
         ' CHGDIS is two 50-character halves, each padded or cut to exactly 50. For example
         ' "ABC" becomes "ABC" plus 47 spaces, giving 100 characters in all.
         Dim sbCHGDIS As New StringBuilder(Mid(strTemp.PadRight(50), 1, 50))
         ' A Nothing result from either request makes PadRight throw.
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(CHGDIS1, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(CHGDIS1, 1, 70)
         sbCHGDIS = sbCHGDIS.Append(Mid(strTemp.PadRight(50), 1, 50))
         ' UserDiNo is a zero-based index and must be 0 to 99, or the StringBuilder throws.
         sbCHGDIS(TELTANORClass.UserDiNo) = "Y"c
 
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(EMPMASK, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(EMPMASK, 1, 70)
         Dim sbEMPMASK As New StringBuilder(strTemp)
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(GUIEMPID, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(GUIEMPID, 1, 70)
         Dim sbGUIEMPID As New StringBuilder(strTemp)
 
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(GETEMX, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(GETEMX, 1, 70)
         Dim sbGETEMX As New StringBuilder(strTemp)
 
-        strTemp = CType(TELTANORClass.ProcessRequestForUSERSEC(PP0002KC, 1, 70), String)
+        strTemp = TELTANORClass.ProcessRequestForUSERSEC(PP0002KC, 1, 70)
         Dim sbPP0002KC As New StringBuilder(strTemp)
 
 
@@ -283,7 +280,6 @@ Module EntryPoint
                 ' ii is never reset, so numbering continues across records.
                 ii = ii + 1                                ' Counter for sub-records
                 ReDim Preserve B(ii - 1)                   ' Resize the sub-record array
-                Dim tmp As String = (Mid(A(i), iii, L))     ' Just a temporary variable
                 ' Mid returns fewer than L characters when the string runs out.
                 B(ii - 1) = Mid(A(i), iii, L)              ' Assign the sub-record to the return array
                 iii = iii + L                               ' Each time we assign a sub-record we move 'L' places in the original
@@ -328,7 +324,6 @@ Module EntryPoint
             TELTANORGlobal.ShowProgress(TELTANORGlobal.ApplicationFriendlyName, "Done getting Masterfiles. Launching application..", 99, True)
 
         Catch ex As Exception
-            Dim y As Exception = ex
             ' Releases the wait in main, which would otherwise spin for good.
             _MasterfilesReceived = True
         End Try

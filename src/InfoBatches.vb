@@ -709,14 +709,13 @@ Public Class InfoBatches
   End Sub 'AddDataToDataSet
 
   Protected Friend Sub UpdateGrid()
-    Dim dt As New DataTable
+    Dim dt As DataTable
     ' This relies on the Table1 name set in AddDataToDataSet. If the table is missing, nothing is
     ' updated and the progress display is not closed.
     dt = _SearchData_DataSet.Tables("Table1")
 
     If Not dt Is Nothing Then
 
-      Dim dc As New DataColumn
       Dim dr As DataRow
 
       Dim i As Integer = 0
@@ -907,10 +906,9 @@ Public Class InfoBatches
   ''' text at 8-37 and the update time as HHMMSS at 46-51.
   ''' </summary>
   Protected Friend Sub UpdateBatchEnvironmentGrid(ByVal strBatchRecords As String())
-    Dim dt As New DataTable
+    Dim dt As DataTable
     dt = _BatchEnvironment_Dataset.Tables("Table1")
 
-    Dim dc As New DataColumn
     Dim dr As DataRow
 
     Dim i As Integer = 0
@@ -966,7 +964,6 @@ Public Class InfoBatches
     Dim intTotalRecsReturned As Integer = CInt(MH.strRec_Size)
     Dim strRecords As String() = EntryPoint._SCB.Records
 
-    Dim y As Integer = 0
     _RecordCount = 0
 
     System.Windows.Forms.Application.DoEvents()
@@ -1009,7 +1006,6 @@ Public Class InfoBatches
 
     Dim intTotalRecsReturned As Integer = CInt(MH.strRec_Size)
     Dim strRecords As String() = EntryPoint._SCB.Records
-    Dim y As Integer = 0
     _RecordCount = 0
 
     System.Windows.Forms.Application.DoEvents()
@@ -1241,7 +1237,6 @@ Public Class InfoBatches
 
     Dim strBatchUpdateInfo As String()
 
-    Dim y As Integer = 0
     _RecordCount = 0
 
     System.Windows.Forms.Application.DoEvents()

@@ -332,7 +332,6 @@ Public Class dlgChangeXBatch
     Private Sub GetXBatch()
 
 
-        Dim sbData As New System.Text.StringBuilder()
         Dim strStatusText As String = ""
         Dim bo As New InfoBatches
 
@@ -340,10 +339,9 @@ Public Class dlgChangeXBatch
         Dim searchParms As InfoBatches.BatchSearchParms = bo.SearchParms
         With searchParms
             .District = District
-            Dim s As String = Space(100)
             ' The district array is sent as 100 blanks, and every unused criterion is a single
             ' blank.
-            .DiArray = s
+            .DiArray = Space(100)
 
             .Year = _CurrYrNo
             ' The same number for begin and end limits the search to exactly that batch.
