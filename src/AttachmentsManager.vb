@@ -50,15 +50,15 @@ Public Class AttachmentsManager
     End Sub
 
     Public Shared Function GetAttachmentAccessForModule(ByVal docType As String) As AttachmentAccess
-        Dim myAcess As New AttachmentAccess
+        Dim myAccess As New AttachmentAccess
 
         ' Without the IsQDBI check or a loaded entry, the caller gets the default structure: no
         ' access and not read-only. Only the "BA" document type is loaded.
         If _MySocketProxy.IsQDBI AndAlso AttachmentAccessDic.ContainsKey(docType) Then
-            myAcess = AttachmentAccessDic(docType)
+            myAccess = AttachmentAccessDic(docType)
         End If
 
-        Return myAcess
+        Return myAccess
     End Function
 
     Public Shared Sub LaunchAttachmentTool(ByVal docType As AttachmentDocType, ByVal DiNo As String, ByVal fy As String, ByVal Id As String)

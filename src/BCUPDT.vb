@@ -205,17 +205,17 @@ Public Class BCUPDT
     ''' </summary>
     Protected Friend Sub LoadUserSec(ByVal strValues As String)
         ' Holds offset + 1 of the field about to be read, e.g. 15 just before Substring(14, 1).
-        Dim letHERE As Integer
+        Dim intFieldPosition As Integer
         ' A short string throws at the first out-of-range Substring and the catch ends parsing
         ' there. Fields already read keep their new values; the rest keep whatever they held
         ' before.
         Try
             If Not CoreRoutines.BlankStringValue(strValues) Then
 
-                letHERE = 1
+                intFieldPosition = 1
                 _access_flag = strValues.Substring(0, 1)
 
-                letHERE = 2
+                intFieldPosition = 2
                 _super_user = strValues.Substring(1, 1)
                 ' The comparison is case-sensitive, so only "N" takes this branch. It forces these
                 ' seven flags to "N" and never reads offsets 14 and 18-24.
@@ -229,76 +229,76 @@ Public Class BCUPDT
                     _unvoid_batch = "N"
                 Else
                     ' Taken for any other super-user value, including "Y" and a lowercase "n".
-                    letHERE = 15
+                    intFieldPosition = 15
                     _add_batch_9000to9999 = strValues.Substring(14, 1)
 
-                    letHERE = 19
+                    intFieldPosition = 19
                     _release_batch = strValues.Substring(18, 1)
 
-                    letHERE = 21
+                    intFieldPosition = 21
                     _setup_batch = strValues.Substring(20, 1)
 
-                    letHERE = 22
+                    intFieldPosition = 22
                     _reopen_batch = strValues.Substring(21, 1)
 
-                    letHERE = 23
+                    intFieldPosition = 23
                     _rehold_batch = strValues.Substring(22, 1)
 
-                    letHERE = 24
+                    intFieldPosition = 24
                     _void_batch = strValues.Substring(23, 1)
 
-                    letHERE = 25
+                    intFieldPosition = 25
                     _unvoid_batch = strValues.Substring(24, 1)
                 End If
 
                 ' These offsets are read after the super-user block. When super user is not "N", a
                 ' string that ends before offset 24 stops before dist_flag is read.
-                letHERE = 3
+                intFieldPosition = 3
                 _dist_flag = strValues.Substring(2, 1)
 
-                letHERE = 4
+                intFieldPosition = 4
                 _odometer_flag = strValues.Substring(3, 1)
 
-                letHERE = 5
+                intFieldPosition = 5
                 _restrict_odometer_flag = strValues.Substring(4, 1)
 
-                letHERE = 6
+                intFieldPosition = 6
                 ' Ranges stay as four-character text, e.g. "0001" and "8999" in the defaults;
                 ' nothing here checks that they are numeric.
                 _batch_start_range = strValues.Substring(5, 4)
 
-                letHERE = 10
+                intFieldPosition = 10
                 _batch_end_range = strValues.Substring(9, 4)
 
-                letHERE = 14
+                intFieldPosition = 14
                 _add_batch_0000to8999 = strValues.Substring(13, 1)
 
-                letHERE = 16
+                intFieldPosition = 16
                 _close_batch = strValues.Substring(15, 1)
 
-                letHERE = 17
+                intFieldPosition = 17
                 _audit_batch = strValues.Substring(16, 1)
 
-                letHERE = 18
+                intFieldPosition = 18
                 _inspect_batch = strValues.Substring(17, 1)
 
-                letHERE = 20
+                intFieldPosition = 20
                 _request_batch = strValues.Substring(19, 1)
 
-                letHERE = 26
+                intFieldPosition = 26
                 _void_all_batches = strValues.Substring(25, 1)
 
-                letHERE = 27
+                intFieldPosition = 27
                 If strValues.Substring(26, 1) = "Y" Then
                     _reopen_closed_batch = "Y"
                 Else
                     _reopen_closed_batch = strValues.Substring(26, 1)
                 End If
 
-                letHERE = 28
+                intFieldPosition = 28
                 _modify_batch_desc = strValues.Substring(27, 1)
 
-                letHERE = 29
+                intFieldPosition = 29
                 _Allow_Add_Non_Zero_Revolving_Batch = strValues.Substring(28, 1)
             End If
         Catch ex As Exception

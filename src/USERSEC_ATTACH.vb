@@ -54,16 +54,16 @@ Friend Structure USERSEC_ATTACH
     End Sub
 
     Friend Function GetUsersec(ByVal thetype As String) As String
-        Dim retunval As String = ""
+        Dim returnValue As String = ""
         Try
             Call Setup(thetype)
             If _CurrentIDIdx > -1 Then
-                retunval = _TypeBuffer(_CurrentIDIdx)
+                returnValue = _TypeBuffer(_CurrentIDIdx)
             End If
         Catch ex As Exception
 
         End Try
-        Return retunval
+        Return returnValue
     End Function
 
     ''' <summary>

@@ -79,7 +79,7 @@ Public Class dlgSetBatchEnviron
     Private Sub cmdSave(ByVal strMode As String)
         Dim intCounter As Integer
         Dim strDistrict As String = ""
-        Dim strSuppressflag As String = "S"
+        Dim strNumberingFlag As String = "S"
 
         If recsChanged > 0 Then
             With qgDistrictRecords
@@ -93,8 +93,8 @@ Public Class dlgSetBatchEnviron
                         ' The entry starts with "R" if revolving is "Y", otherwise "S". For
                         ' district "05" with revolving on, the entry is "R 05" followed by
                         ' UserYear. Entries are joined with no separator.
-                        strSuppressflag = IIf(.Rows(intCounter).Cells("colAllowRev").Value = "Y", "R", "S")
-                        strDistrict = strDistrict & strSuppressflag & " " _
+                        strNumberingFlag = IIf(.Rows(intCounter).Cells("colAllowRev").Value = "Y", "R", "S")
+                        strDistrict = strDistrict & strNumberingFlag & " " _
                             & .Rows(intCounter).Cells("colDistrict").Value & TELTANORClass.UserYear
                     End If
                 Next intCounter

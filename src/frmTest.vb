@@ -8,22 +8,22 @@ Public Class frmTest
   ''' Field initializers run before InitializeComponent, so each manager is built while the form has
   ''' none of its designer controls yet.
   ''' </summary>
-  Dim X As New TELTANORStatusStripManager(Me)
-  Dim Y As New TELTANORStatusStripManager(Me, TELTANORStatusStripMode.QSBottomMode)
-  Dim Z As New TELTANORStatusStripManager(Me, TELTANORStatusStripMode.QSBottomMode, DATA_FORM_MODE.QAdd)
+  Dim _SSManager As New TELTANORStatusStripManager(Me)
+  Dim _BottomSSManager As New TELTANORStatusStripManager(Me, TELTANORStatusStripMode.QSBottomMode)
+  Dim _BottomAddSSManager As New TELTANORStatusStripManager(Me, TELTANORStatusStripMode.QSBottomMode, DATA_FORM_MODE.QAdd)
 
   Private Sub TeltanorCommandButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton1.Click
 
   End Sub
 
   Private Sub TeltanorCommandButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton2.Click
-    ' Shared calls name the form on every call; the instance calls below use the form X was built
-    ' with.
+    ' Shared calls name the form on every call; the instance calls below use the form _SSManager
+    ' was built with.
     TELTANORStatusStripManager.setStatusMessage(Me, "message Set by static call")
   End Sub
 
   Private Sub TeltanorCommandButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton3.Click
-    X.setStatusMessage("message set by instance call")
+    _SSManager.setStatusMessage("message set by instance call")
   End Sub
 
   Private Sub TeltanorCommandButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton4.Click
@@ -31,7 +31,7 @@ Public Class frmTest
   End Sub
 
   Private Sub TeltanorCommandButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton5.Click
-    X.setUsersecString("usersec message set by instance call")
+    _SSManager.setUsersecString("usersec message set by instance call")
   End Sub
 
   Private Sub TeltanorCommandButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TeltanorCommandButton6.Click
