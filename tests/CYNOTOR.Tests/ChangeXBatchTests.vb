@@ -1,5 +1,5 @@
 ''' <summary>
-''' Changing an X batch's due-date limits (issue 5) on a non-QDBI server. Only this file changes
+''' Changing an X batch's due-date limits on a non-QDBI server. Only this file changes
 ''' district 81's X batches 0001 and 0002.
 ''' </summary>
 Public Class ChangeXBatchTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Find, status changes and description saves (issue 3). Only this file changes district 80's
+''' Find, status changes and description saves. Only this file changes district 80's
 ''' batches 0001 (closed) and 9001 (description); the rule tests work on grids of their own.
 ''' </summary>
 Public Class FindAndUpdateTests
